@@ -69,7 +69,7 @@ Public Class frmMain
             End If
             If strCmdLineUpper.StartsWith("/R") Then
                 'ARG: Auto kill unesseccary processes and start game/app (Minimized), then when it stops, restart (minimized) the unnessesasry programs.
-                Dim strGame As String = strCmdLineUpper.Substring(3)
+                Dim strGame As String = Command.Substring(3)
                 Me.Hide()
                 For intCnt = 1 To lstTasks.Items.Count
                     ' /T also ends child processes and /F forces the close. Each call waits up to
