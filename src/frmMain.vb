@@ -15,7 +15,7 @@ Public Class frmMain
     End Sub
     ''' <summary>
     ''' Only the after-game option is saved here; both lists are saved whenever an entry is added or
-    ''' removed.
+    ''' removed, or a list is cleared.
     ''' </summary>
     Private Sub frmMain_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If opt1.Checked = True Then
@@ -31,9 +31,9 @@ Public Class frmMain
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadList()
         LoadList2()
-        opnGame.InitialDirectory = "%ProgramFiles%"
-        opnStart.InitialDirectory = "%ProgramFiles%"
-        savIcon.InitialDirectory = "%USERPROFILE%\Desktop"
+        opnGame.InitialDirectory = Environment.ExpandEnvironmentVariables("%ProgramFiles%")
+        opnStart.InitialDirectory = Environment.ExpandEnvironmentVariables("%ProgramFiles%")
+        savIcon.InitialDirectory = Environment.ExpandEnvironmentVariables("%USERPROFILE%\Desktop")
         Dim iAfter As Integer
         ' Registry.GetValue returns the default 1 when the value is missing but Nothing when the
         ' key is missing. Nothing converts to 0, so no case matches and opt1 stays checked from
@@ -61,7 +61,6 @@ Public Class frmMain
                 'ARG: Kill the unnecessary processes. ONLY Kills processes. (Runs In background)
                 Me.Hide()
                 For intCnt = 1 To lstTasks.Items.Count
-                    MsgBox("taskkill.exe /IM " & lstTasks.Items(intCnt - 1), vbOKOnly)
                     Shell("taskkill.exe /IM " & lstTasks.Items(intCnt - 1), AppWinStyle.Hide, True, 3000)
                 Next
                 MsgBox("Tasks have been stoppped.", vbInformation, "Auto TaskKill")
@@ -199,6 +198,8 @@ Public Class frmMain
             txtIcon.Text = savIcon.FileName
         End If
         savIcon.InitialDirectory = ""
+        ' Cancelled with no path chosen yet: there is nowhere to save a shortcut.
+        If txtIcon.Text = "" Then Exit Sub
         If My.Computer.FileSystem.FileExists(txtGame.Text) Then
             Dim strAppName As String = txtGame.Text.Substring(InStr(txtName.Text, "\"))
             Do While InStr(strAppName, "\") > 0
@@ -249,6 +250,7 @@ Public Class frmMain
         cmdRem.Enabled = True
     End Sub
     Private Sub cmdRem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRem.Click
+        If lstTasks.SelectedIndex = -1 Then Exit Sub
         ' The removed entry goes back into the text box so it can be edited and added again.
         txtName.Text = lstTasks.Items(lstTasks.SelectedIndex)
         lstTasks.Items.RemoveAt(lstTasks.SelectedIndex)
@@ -269,6 +271,7 @@ Public Class frmMain
         SaveList2()
     End Sub
     Private Sub cmdRem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRem2.Click
+        If lstStart.SelectedIndex = -1 Then Exit Sub
         txtStart.Text = lstStart.Items(lstStart.SelectedIndex)
         lstStart.Items.RemoveAt(lstStart.SelectedIndex)
         cmdRem2.Enabled = False
@@ -276,9 +279,11 @@ Public Class frmMain
     End Sub
     Private Sub cmdClear2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear2.Click
         lstStart.Items.Clear()
+        SaveList2()
     End Sub
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
         lstTasks.Items.Clear()
+        SaveList()
     End Sub
 
     Private Sub cmdStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStart.Click
