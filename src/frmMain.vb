@@ -198,7 +198,6 @@ Public Class frmMain
             txtIcon.Text = savIcon.FileName
         End If
         savIcon.InitialDirectory = ""
-        ' Cancelled with no path chosen yet: there is nowhere to save a shortcut.
         If txtIcon.Text = "" Then Exit Sub
         If My.Computer.FileSystem.FileExists(txtGame.Text) Then
             Dim strAppName As String = txtGame.Text.Substring(InStr(txtName.Text, "\"))
