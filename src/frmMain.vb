@@ -28,7 +28,7 @@ Public Class frmMain
             Registry.SetValue(sRegKey, "Option", "3")
         End If
     End Sub
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadList()
         LoadList2()
         opnGame.InitialDirectory = Environment.ExpandEnvironmentVariables("%ProgramFiles%")
@@ -226,7 +226,7 @@ Public Class frmMain
         ' 1 is a normal window.
         oWS.WindowStyle = 1
         If My.Computer.FileSystem.FileExists(txtGame.Text) Then
-            ' The "/R " prefix and the path match what Form1_Load parses. If the game file does
+            ' The "/R " prefix and the path match what frmMain_Load parses. If the game file does
             ' not exist the shortcut only kills tasks.
             oWS.Arguments = "/R " & txtGame.Text
         Else
