@@ -80,11 +80,11 @@ Public Class AutoTaskKillTests
         Thread.Sleep(300)
     End Sub
 
-    ' Presses Return in a dialog until it closes.
-    Private Sub Dismiss(id As String)
+    ' Presses a key, Return unless told, in a dialog until it closes.
+    Private Sub Dismiss(id As String, Optional key As String = "Return")
         For i = 1 To 20
             If Run("xdotool", "getwindowname " & id) = "" Then Return
-            Run("xdotool", "windowactivate --sync " & id & " key Return")
+            Run("xdotool", "windowactivate --sync " & id & " key " & key)
             Thread.Sleep(500)
         Next
     End Sub
@@ -266,7 +266,7 @@ Public Class AutoTaskKillTests
         Write(game, "true")
         OpenWindow()
         Click(250, 590)
-        Run("xdotool", "windowactivate --sync " & Find("^Create Shortcut$") & " key Escape")
+        Dismiss(Find("^Create Shortcut$"), "Escape")
         Click(450, 438)
         Choose("Select a Game", game)
         Click(250, 590)
