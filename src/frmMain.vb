@@ -211,7 +211,7 @@ Public Class frmMain
         If My.Computer.FileSystem.FileExists(txtIcon.Text) Then
             ' Removing the old file means the shortcut is built from nothing, not from whatever
             ' already sits at that path.
-            My.Computer.FileSystem.DeleteFile((txtIcon.Text))
+            My.Computer.FileSystem.DeleteFile(txtIcon.Text)
         End If
         'Define Shortcut to be created.
         Dim wshShell As New IWshRuntimeLibrary.WshShell
@@ -219,24 +219,23 @@ Public Class frmMain
         Dim wshShortcut As IWshRuntimeLibrary.IWshShortcut
         strPath = txtIcon.Text
         wshShortcut = wshShell.CreateShortcut(strPath)
-        Dim oWS As IWshRuntimeLibrary.IWshShortcut = wshShortcut
 
         'Set the Details for the shortcut.
-        oWS.TargetPath = Assembly.GetExecutingAssembly.Location.ToString
+        wshShortcut.TargetPath = Assembly.GetExecutingAssembly.Location
         ' 1 is a normal window.
-        oWS.WindowStyle = 1
+        wshShortcut.WindowStyle = 1
         If My.Computer.FileSystem.FileExists(txtGame.Text) Then
             ' The "/R " prefix and the path match what frmMain_Load parses. If the game file does
             ' not exist the shortcut only kills tasks.
-            oWS.Arguments = "/R " & txtGame.Text
+            wshShortcut.Arguments = "/R " & txtGame.Text
         Else
-            oWS.Arguments = "/K"
+            wshShortcut.Arguments = "/K"
         End If
         If My.Computer.FileSystem.FileExists(txtGame.Text) Then
-            oWS.IconLocation = txtGame.Text
+            wshShortcut.IconLocation = txtGame.Text
         End If
-        oWS.Save()
-        oWS = Nothing
+        wshShortcut.Save()
+        wshShortcut = Nothing
         MsgBox("Shortcut created. To test that everything works, close this application and run the new shortcut you created.", MsgBoxStyle.Information, "Auto TaskKill")
     End Sub
     Private Sub txtGame_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtGame.TextChanged
